@@ -1,0 +1,102 @@
+Imports System.IO
+
+Public Class frmOptions
+    Public OptionsTimeOut As Boolean
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+
+    End Sub
+
+    Private Sub imgHome_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgHome.Click
+        Me.Close()
+    End Sub
+
+    Private Sub frmOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        txtCrib.Text = Config.strDesignatedCrib
+        txtCrib.BackColor = Color.Green
+        txtCrib.Focus()
+        txtCrib.SelectAll()
+        ' Timer1 reads Config.strTimeOut as milliseconds.
+        Timer1.Interval = Config.strTimeOut
+        Timer1.Enabled = True
+    End Sub
+
+    Private Sub imgSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgSave.Click
+        processOptions()
+    End Sub
+
+    Private Sub txtCrib_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCrib.KeyPress
+        If (e.KeyChar = Chr(13)) Or (e.KeyChar = Chr(9)) Then
+            ' Stopped so the modal save message cannot trip the timeout, then restarted for a full
+            ' period afterwards.
+            Timer1.Enabled = False
+            processOptions()
+            Timer1.Interval = Config.strTimeOut
+            Timer1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub processOptions()
+
+        Dim strAppPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString())
+        Dim strURLCrib As String
+        Dim strCompanyCode As String
+        Dim strCrib As String
+        Dim strEnableBeeperCrib As String
+        Dim strEnableBeeperFastLane As String
+        Dim strAutoShutdownScan As String
+        ' With no config file, nothing is saved and no message appears.
+        If File.Exists(strAppPath & "\config.txt") Then
+            Dim objReader As StreamReader = File.OpenText(strAppPath & "\config.txt")
+            Dim strRowText As String
+            Dim strPreviousLine As String = ""
+            Dim strTotalPreviousLine As String
+
+            ' Every line is read, but only the last line's fields survive, and the rewrite below
+            ' leaves the file with that single line.
+            Do While objReader.Peek() <> -1
+                strRowText = objReader.ReadLine
+                ' A line needs at least seven pipe-separated fields, and index 4 is the crib. For
+                ' example, "a|b|c|d|OLD|e|f" is written back as "a|b|c|d|NEW|e|f".
+                Dim strArray As String() = strRowText.Split("|"c)
+                Dim strTimeOut As String
+                strURLCrib = strArray(0)
+                strCompanyCode = strArray(1)
+                strEnableBeeperCrib = strArray(2)
+                strEnableBeeperFastLane = strArray(3)
+                strCrib = strArray(4)
+                strAutoShutdownScan = strArray(5)
+                strTimeOut = strArray(6)
+                strPreviousLine = strURLCrib & "|" & strCompanyCode & "|" & strEnableBeeperCrib & "|" & strEnableBeeperFastLane
+                strTotalPreviousLine = strAutoShutdownScan & "|" & strTimeOut
+            Loop
+            objReader.Close()
+            ' The reader is closed first because CreateText truncates the same file.
+            Dim objFile As StreamWriter = File.CreateText(strAppPath & "\config.txt")
+            With objFile
+                .WriteLine(strPreviousLine & "|" & txtCrib.Text & "|" & strTotalPreviousLine)
+            End With
+            objFile.Close()
+            MsgBox("Save Completed.", MsgBoxStyle.OkOnly)
+        End If
+    End Sub
+
+    Private Sub txtCrib_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCrib.TextChanged
+        ' Each edit restarts the inactivity count.
+        Timer1.Enabled = False
+        Timer1.Interval = Config.strTimeOut
+        Timer1.Enabled = True
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        ' This is set before closing. Home closes the form without setting it.
+        OptionsTimeOut = True
+        Me.Close()
+    End Sub
+End Class

@@ -16,7 +16,7 @@ Public Class Config
 
     Public Shared Sub DBConnect()
 
-        Dim strAppPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.ToString)
+        Dim strAppPath As String = Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
 
         ' * if config.txt exists, read server, database, login and password data
         If File.Exists(strAppPath & "\config.txt") Then

@@ -171,13 +171,13 @@ Partial Public Class frmAdjustBinSearch
             strMySQL = "SELECT Station, MyNo FROM Bin WHERE Station=@Station AND MyNo=@MyNo"
             cmdBin = New SqlCommand(strMySQL, cnBin)
             cmdBin.Parameters.Add(New SqlParameter("@Station", If(Config.strDesignatedCrib, "")))
-            cmdBin.Parameters.Add(New SqlParameter("@MyNo", If(strBin, "")))
+            cmdBin.Parameters.Add(New SqlParameter("@MyNo", If(strSelBin, "")))
             myReader = cmdBin.ExecuteReader(CommandBehavior.CloseConnection)
 
-            ' paramBin is set before the existence check, so it holds strBin on every path.
-            frmAdjustBinSearch.paramBin = strBin
+            ' paramBin is set before the existence check, so it holds the selected bin on every path.
+            frmAdjustBinSearch.paramBin = strSelBin
 
-            If Not myReader.Read() Then 'if selected bin does not exist
+            If myReader.Read() Then 'if selected bin exists
                 GetBinInfo()
                 dlgAdjustPrompt = New frmAdjustPrompt 'pass info to adjustprompt dialog
                 dlgAdjustPrompt.ShowDialog()

@@ -44,7 +44,7 @@ Public Class frmOptions
 
     Private Sub processOptions()
 
-        Dim strAppPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString())
+        Dim strAppPath As String = Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
         Dim strURLCrib As String
         Dim strCompanyCode As String
         Dim strCrib As String

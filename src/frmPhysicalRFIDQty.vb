@@ -93,6 +93,8 @@ Public Class frmPhysicalRFIDQty
     End Sub
 
     Private Sub imgHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgHome.Click
+        PhysicalRFIDQtyHome = True
+        Me.Close()
     End Sub
 
     ''' <summary>

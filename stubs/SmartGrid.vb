@@ -101,6 +101,7 @@ Namespace Resco.Controls.SmartGrid
                 view = New DataGridViewTextBoxColumn
             End If
             view.HeaderText = column.HeaderText
+            view.MinimumWidth = 2
             view.Width = Math.Max(column.Width, 2)
             _grid.Columns.Add(view)
         End Sub

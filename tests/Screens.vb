@@ -71,50 +71,68 @@ End Class
 
 ''' <summary>
 ''' Drives the screens from a Windows Forms timer, whose ticks go on inside every modal loop that
-'''' the screens open. Each step waits for the newest visible form of its type that no earlier step
-''' took, then acts on it; Messages keeps the text of each message box answered.
+''' the screens open. A step waits until it finds its form, then acts from the message loop;
+''' Messages keeps the text of each message box answered.
 ''' </summary>
 Public Class Driver
-    Private ReadOnly _steps As New Queue(Of KeyValuePair(Of Func(Of Form), Action(Of Form)))
+    Private Class [Step]
+        Public Find As Func(Of Form)
+        Public Act As Action(Of Form)
+        Public Takes As Boolean
+    End Class
+
+    Private ReadOnly _steps As New Queue(Of [Step])
     Private ReadOnly _taken As New HashSet(Of Form)
     Private WithEvents _timer As New Timer With {.Interval = 50}
     Private _deadline As Date
     Private _failure As Exception
     Public ReadOnly Messages As New List(Of String)
 
-    Public Sub [On](Of T As Form)(ByVal action As Action(Of T))
-        _steps.Enqueue(New KeyValuePair(Of Func(Of Form), Action(Of Form))(
-            Function() Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible AndAlso Not _taken.Contains(f)),
-            Sub(f) action(CType(f, T))))
-    End Sub
-
     ''' <summary>
-    ''' Acts once no message box is open, on whatever screen is on top.
+    ''' Acts on the newest visible form of type T that no earlier step took.
     ''' </summary>
-    Public Sub [Then](ByVal action As Action)
-        _steps.Enqueue(New KeyValuePair(Of Func(Of Form), Action(Of Form))(
-            Function() If(Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"), Nothing, Application.OpenForms(0)),
-            Sub(f) action()))
+    Public Sub [On](Of T As Form)(ByVal action As Action(Of T))
+        _steps.Enqueue(New [Step] With {.Takes = True, .Act = Sub(f) action(CType(f, T)),
+            .Find = Function() Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible AndAlso Not _taken.Contains(f))})
     End Sub
 
     ''' <summary>
     ''' Answers the next message box with the button named.
     ''' </summary>
     Public Sub Answer(ByVal button As String)
-        _steps.Enqueue(New KeyValuePair(Of Func(Of Form), Action(Of Form))(
-            Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not _taken.Contains(f) AndAlso f.GetType().Name = "MessageBoxForm"),
-            Sub(f)
-                Messages.Add(CStr(Field(f, "msgbox_text")))
-                CType(Field(f, "buttons"), Button()).First(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = button).PerformClick()
-            End Sub))
+        _steps.Enqueue(New [Step] With {.Takes = True,
+            .Find = Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not _taken.Contains(f) AndAlso IsMessageBox(f)),
+            .Act = Sub(f)
+                       Messages.Add(CStr(Field(f, "msgbox_text")))
+                       CType(Field(f, "buttons"), Button()).First(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = button).PerformClick()
+                   End Sub})
     End Sub
+
+    ''' <summary>
+    ''' Acts once the condition holds.
+    ''' </summary>
+    Public Sub [When](ByVal condition As Func(Of Boolean), ByVal action As Action)
+        _steps.Enqueue(New [Step] With {.Act = Sub(f) action(), .Find = Function() If(condition(), Application.OpenForms(0), Nothing)})
+    End Sub
+
+    ''' <summary>
+    ''' Acts once no message box is open.
+    ''' </summary>
+    Public Sub [Then](ByVal action As Action)
+        [When](Function() Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso IsMessageBox(f)), action)
+    End Sub
+
+    Private Shared Function IsMessageBox(ByVal f As Form) As Boolean
+        Return f.GetType().Name = "MessageBoxForm"
+    End Function
 
     Private Shared Function Field(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
 
     ''' <summary>
-    ''' Shows the form as a dialog until it closes; fails if a step is left or 30 seconds pass.
+    ''' Shows the form as a dialog until it closes; fails if a step failed or is left, or if 30
+    ''' seconds pass.
     ''' </summary>
     Public Sub Run(ByVal form As Form)
         _deadline = Date.Now.AddSeconds(30)
@@ -132,16 +150,16 @@ Public Class Driver
             Return
         End If
         If _steps.Count = 0 Then Return
-        Dim target As Form = _steps.Peek().Key.Invoke()
+        Dim target As Form = _steps.Peek().Find()
         If target Is Nothing Then Return
-        _taken.Add(target)
-        Dim action As Action(Of Form) = _steps.Dequeue().Value
+        Dim current As [Step] = _steps.Dequeue()
+        If current.Takes Then _taken.Add(target)
         ' Run from the message loop rather than inside Tick, since Mono holds the timer back while
         ' its Tick runs, and an action may open a modal loop.
         target.BeginInvoke(New MethodInvoker(
             Sub()
                 Try
-                    action(target)
+                    current.Act(target)
                 Catch ex As Exception
                     _failure = ex
                     Abort()

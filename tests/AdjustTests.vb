@@ -22,7 +22,7 @@ Public Class AdjustTests
             [step](ui)
         Next
         ui.Then(Sub()
-                    Click(screen.imgHome)
+                    If Not screen.IsDisposed Then Click(screen.imgHome)
                     menu.Close()
                 End Sub)
         ui.Run(menu)
@@ -43,6 +43,25 @@ Public Class AdjustTests
 
         Assert.Equal(7, Sql("SELECT OnHand FROM Bin WHERE MyNo = 'A1'"))
         Assert.Equal(20, Sql("SELECT OnHand FROM Bin WHERE MyNo = 'A2'"))
+    End Sub
+
+    <Fact>
+    Public Sub QuantityWithNoDigitIsInvalid()
+        Dim prompt As frmAdjustPrompt = Nothing
+        Dim ui As Driver = Adjust(Sub(f)
+                                      f.txtBin.Text = "A1"
+                                      Press(f.txtBin, ChrW(13))
+                                  End Sub,
+                                  Sub(d) d.On(Of frmAdjustPrompt)(Sub(p)
+                                                                      prompt = p
+                                                                      p.txtQty.Text = "abc"
+                                                                      Press(p.txtQty, ChrW(13))
+                                                                  End Sub),
+                                  Sub(d) d.Answer("OK"),
+                                  Sub(d) d.Then(Sub() Click(prompt.imgHome)))
+
+        Assert.Equal({"Invalid Qty."}, ui.Messages)
+        Assert.Equal(10, Sql("SELECT OnHand FROM Bin WHERE MyNo = 'A1'"))
     End Sub
 
     <Fact>

@@ -131,6 +131,7 @@ Public Class frmAdjustBin
 
                 ' * on return from frmAdjustBinSearch, get logical value to see if the user clicked "Home"
                 blnAdjustBinSearchHome = frm.AdjustBinSearchHome
+                frm.Dispose()
                 ' Home chosen in the search form is passed on by closing this form too.
                 If blnAdjustBinSearchHome Then
                     Me.AdjustBinHome = True
@@ -169,6 +170,7 @@ Public Class frmAdjustBin
 
             ' * on return from frmAdjustBinSearch, get logical value to see if the user clicked "Home"
             blnAdjustBinSearchHome = frm.AdjustBinSearchHome
+            frm.Dispose()
             If blnAdjustBinSearchHome Then
                 Me.AdjustBinHome = True
                 Me.Close()
@@ -310,6 +312,7 @@ Public Class frmAdjustBin
             Else
                 MsgBox("Invalid Bin.")
                 Me.txtBin.BackColor = Color.Red
+                Me.Timer1.Enabled = True
             End If
 
             ' * Close the DataReader, connection to the DB, and set objects to nothing
@@ -351,6 +354,7 @@ Public Class frmAdjustBin
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The flag lets the caller tell an idle close apart from Home.
+        Me.Timer1.Enabled = False
         Me.AdjustBinTimeOut = True
         Me.Close()
     End Sub

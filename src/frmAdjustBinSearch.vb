@@ -92,12 +92,14 @@ Partial Public Class frmAdjustBinSearch
     End Sub
 
     Private Sub imgBack_Click(ByVal sender As Object, ByVal e As EventArgs) Handles imgBack.Click
+        Timer1.Enabled = False
         Dim dlgAdjustBin As New frmAdjustBin
         dlgAdjustBin.ShowDialog()
         Me.Close()
     End Sub
 
     Private Sub imgHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgHome.Click
+        Timer1.Enabled = False
         Me.Close()
     End Sub
 
@@ -185,6 +187,7 @@ Partial Public Class frmAdjustBinSearch
             Else
                 MsgBox("Invalid Bin.")
             End If
+            myReader.Close()
         Catch ex As Exception
             MsgBox(ex.Message.ToString)
         End Try
@@ -200,6 +203,7 @@ Partial Public Class frmAdjustBinSearch
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         ' Only this path sets AdjustBinSearchHome, marking the close as an idle timeout.
+        Timer1.Enabled = False
         AdjustBinSearchHome = True
         Me.Close()
     End Sub

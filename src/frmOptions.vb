@@ -14,6 +14,7 @@ Public Class frmOptions
     End Sub
 
     Private Sub imgHome_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgHome.Click
+        Timer1.Enabled = False
         Me.Close()
     End Sub
 
@@ -28,7 +29,10 @@ Public Class frmOptions
     End Sub
 
     Private Sub imgSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgSave.Click
+        Timer1.Enabled = False
         processOptions()
+        Timer1.Interval = Config.strTimeOut
+        Timer1.Enabled = True
     End Sub
 
     Private Sub txtCrib_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCrib.KeyPress
@@ -96,6 +100,7 @@ Public Class frmOptions
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' This is set before closing. Home closes the form without setting it.
+        Timer1.Enabled = False
         OptionsTimeOut = True
         Me.Close()
     End Sub

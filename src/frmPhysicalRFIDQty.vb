@@ -99,7 +99,7 @@ Public Class frmPhysicalRFIDQty
 
     ''' <summary>
     ''' Forward does one of three things, depending on state: it closes once counting is complete,
-    ''' saves the marks while the grid is shown, and otherwise processes the scanned text.
+    ''' saves the marks while either grid is shown, and otherwise processes the scanned text.
     ''' </summary>
     Private Sub imgForward_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgForward.Click
 
@@ -108,7 +108,7 @@ Public Class frmPhysicalRFIDQty
             Exit Sub
         End If
 
-        If dgrRFID.Visible Then
+        If dgrRFID.Visible Or dgrRFID2.Visible Then
             txtScanRFID.Text = ""
             processPhysicalRFIDQty()
             Exit Sub
@@ -283,6 +283,7 @@ Public Class frmPhysicalRFIDQty
 
                 Loop
 
+                mySecondConn.Close()
                 mySecondConn = Nothing
 
             End If
@@ -552,6 +553,8 @@ Public Class frmPhysicalRFIDQty
     ''' </summary>
     Private Sub processPhysicalRFIDQty()
 
+        ' The marks are read from whichever grid GetMyData filled.
+        Dim dgrRFID As Resco.Controls.SmartGrid.SmartGrid = If(dgrRFID2.Visible, dgrRFID2, Me.dgrRFID)
         Dim cnt As Integer
         Dim updateCmd As SqlCommand
         Dim A As Integer
@@ -569,17 +572,18 @@ Public Class frmPhysicalRFIDQty
             mySecondConn.Open()
 
             Dim strSQL As String
-            strSQL = "SELECT ItemRFID, Item, Serial, QtyType FROM TempItemRF WHERE Crib=@Crib AND Bin=@Bin"
+            strSQL = "SELECT ItemRFID, Item, Serial, QtyType FROM TempItemRF WHERE Crib=@Crib AND Bin=@Bin AND ItemRFID=@ItemRFID"
             Dim mySecondCmd As New System.Data.SqlClient.SqlCommand(strSQL, mySecondConn)
             mySecondCmd.Parameters.Add("@Crib", strDesignatedCrib)
             mySecondCmd.Parameters.Add("@Bin", _strBin)
+            mySecondCmd.Parameters.Add("@ItemRFID", dgrRFID.Cells(cnt, 0).Data.ToString)
             Dim mySecondReader As SqlDataReader = mySecondCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
 
             If mySecondReader.Read Then
 
-                ' A mark that differs from the stored QtyType makes changeMade true. The temp row
-                ' compared here is the first one the reader returns for the bin.
+                ' A mark that differs from the stored QtyType of the row's own tag makes changeMade
+                ' true.
                 If mySecondReader.Item("QtyType").ToString = "O" And CBool(dgrRFID.Cells(cnt, 1).Data) = False Then
                     changeMade = True
                 ElseIf mySecondReader.Item("QtyType").ToString = "B" And CBool(dgrRFID.Cells(cnt, 2).Data) = False Then
@@ -801,6 +805,7 @@ Public Class frmPhysicalRFIDQty
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Timer1.Enabled = False
         PhysicalRFIDQtyTimeOut = True
         Me.Close()
 

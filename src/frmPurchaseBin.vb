@@ -42,11 +42,10 @@ Public Class frmPurchaseBin
     Public NextLineNumber As Integer
     Public strSupplier As String
     ''' <summary>
-    ''' Filled from Item.AvgUnitCost and Item.Cost through implicit conversion to Integer, which
-    ''' rounds to the nearest whole number (2.5 becomes 2, 3.5 becomes 4).
+    ''' Filled from Item.AvgUnitCost and Item.Cost.
     ''' </summary>
-    Public cUnitPrice As Integer
-    Public cUnitCost As Integer
+    Public cUnitPrice As Decimal
+    Public cUnitCost As Decimal
     ''' <summary>
     ''' Set by processPurchaseBin only when the view's ItemLeadTime is not null. A null value keeps
     ''' the previous bin's lead time, and the load event resets it to 0.
@@ -240,6 +239,7 @@ Public Class frmPurchaseBin
                 MsgBox("Invalid Bin.")
                 Me.txtBin.Text = ""
                 Me.txtBin.Focus()
+                Reader.Close()
                 Exit Sub
             End If
             Reader.Close()
@@ -416,7 +416,7 @@ Public Class frmPurchaseBin
         Timer1.Enabled = True
     End Sub
 
-    Private Sub GetNextLine()
+    Private Sub GetNextLine(Optional ByVal strPoNo As String = Nothing)
         Try
             Dim sCommand As SqlCommand
             Dim mySQLConnection As SqlClient.SqlConnection
@@ -432,7 +432,7 @@ Public Class frmPurchaseBin
 
             strSQL = "SELECT TOP 1 Line FROM Release WHERE PoNo=@PoNo ORDER BY Line DESC"
             sCommand = New SqlCommand(strSQL, mySQLConnection)
-            sCommand.Parameters.Add("@PoNo", Me.txtPoNo.Text)
+            sCommand.Parameters.Add("@PoNo", If(strPoNo, Me.txtPoNo.Text))
 
             Reader = sCommand.ExecuteReader(CommandBehavior.CloseConnection)
             If Reader.Read Then
@@ -489,8 +489,9 @@ Public Class frmPurchaseBin
     Private Sub processPurchaseBin()
         txtQty.Focus() ' set focus in qty to refresh textbox
 
-        ' A quantity below 1 returns without any message.
-        If CInt(txtQty.Text) < 1 Then
+        ' A quantity below 1 returns without any message; text that is not a number goes on to
+        ' the checks below.
+        If IsNumeric(txtQty.Text) AndAlso Val(txtQty.Text) < 1 Then
             Exit Sub
         End If
 
@@ -564,6 +565,7 @@ Public Class frmPurchaseBin
                 MsgBox("Invalid Bin.")
                 Me.txtBin.Text = ""
                 Me.txtBin.Focus()
+                Reader.Close()
                 Exit Sub
             End If
             ' The request plus what is already committed must fit the bin count. With BinMyCount
@@ -583,6 +585,7 @@ Public Class frmPurchaseBin
                     Me.txtQty.Text = PX2.ToString
                 End If
                 ' The purchase is not made. The reduced quantity has to be submitted again.
+                Reader.Close()
                 Exit Sub
 
             Else
@@ -590,6 +593,7 @@ Public Class frmPurchaseBin
                     Dim strMsg2 As Integer
                     strMsg2 = MsgBox("Purchase Now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Confirm")
                     If strMsg2 = vbYes Then
+                        Reader.Close()
                         CallStoredProcWithArgs()
                         Exit Sub
                     End If
@@ -601,6 +605,7 @@ Public Class frmPurchaseBin
             Reader = Nothing
             mySQLConnection = Nothing
         Catch ex As Exception
+            MsgBox(ex.Message.ToString)
         End Try
     End Sub
 
@@ -679,10 +684,11 @@ Public Class frmPurchaseBin
     End Sub
 
     ''' <summary>
-    ''' Any key opens the vendor picker, and ReadOnly stops further typing. Setting the text fires
-    ''' txtVend_TextChanged, which restarts the idle timer.
+    ''' Any key opens the vendor picker, and ReadOnly stops further typing. As with the button, the
+    ''' timer is paused while the picker is open.
     ''' </summary>
     Private Sub txtVend_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtVend.KeyPress
+        Timer1.Enabled = False
         Me.txtVend.ReadOnly = True
         Dim objVendor As New frmVendor
         objVendor.ShowDialog()
@@ -690,6 +696,8 @@ Public Class frmPurchaseBin
         Me.txtVend.BackColor = Color.Green
         Me.txtItem.Focus()
         objVendor.Dispose()
+        Timer1.Interval = Config.strTimeOut
+        Timer1.Enabled = True
     End Sub
 
 
@@ -726,7 +734,7 @@ Public Class frmPurchaseBin
         txtQty2.Focus() ' set focus in qty to refresh textbox
 
         ' These checks match the bin path, but there is no capacity check for spot buys.
-        If CInt(txtQty2.Text) < 1 Then
+        If IsNumeric(txtQty2.Text) AndAlso Val(txtQty2.Text) < 1 Then
             Exit Sub
         End If
 
@@ -806,6 +814,7 @@ Public Class frmPurchaseBin
                 NextSpotTranCode = CType(Reader("SpotTranCode"), Integer) + 1
                 ' set SpotTranCode to next spot code
             End If
+            Reader.Close()
 
             Dim spotByCommand As SqlClient.SqlCommand
             Dim spotBySQLConnection As SqlClient.SqlConnection
@@ -829,6 +838,7 @@ Public Class frmPurchaseBin
 
             Dim intRows As Integer
             intRows = spotByCommand.ExecuteNonQuery()
+            spotBySQLConnection.Close()
 
             Dim sCommand2 As SqlCommand
             Dim mySQLConnection2 As SqlConnection
@@ -880,12 +890,11 @@ Public Class frmPurchaseBin
             Param5 = New SqlParameter
             Param5.DbType = System.Data.DbType.String
             Param5.ParameterName = "@PoNo"
-            Param5.Value = txtPoNo.Text
-            sCommand2.Parameters.Add("@PoNo", txtPoNo.Text)
+            Param5.Value = txtPoNo2.Text
+            sCommand2.Parameters.Add("@PoNo", txtPoNo2.Text)
 
-            ' GetNextLine numbers against txtPoNo, the same box passed as @PoNo above, so spot
-            ' lines continue that PO's line sequence.
-            GetNextLine()
+            ' Spot lines continue the line sequence of the spot PO passed as @PoNo above.
+            GetNextLine(txtPoNo2.Text)
 
             Param11 = New SqlParameter
             Param11.DbType = System.Data.DbType.Int32
@@ -926,16 +935,15 @@ Public Class frmPurchaseBin
             Param16_UnitPrice = New SqlParameter
             Param16_UnitPrice.DbType = System.Data.DbType.Currency
             Param16_UnitPrice.ParameterName = "@UnitPrice"
-            ' Unit price and cost are whatever the last bin lookup on the Purchase tab loaded, and
-            ' 0 if there was none.
-            Param16_UnitPrice.Value = cUnitPrice
-            sCommand2.Parameters.Add("@UnitPrice", cUnitPrice)
+            ' A spot item has no price or cost here; those of the Purchase tab's bin are not its own.
+            Param16_UnitPrice.Value = 0D
+            sCommand2.Parameters.Add("@UnitPrice", 0D)
 
             Param15_UnitCost = New SqlParameter
             Param15_UnitCost.DbType = System.Data.DbType.Currency
             Param15_UnitCost.ParameterName = "@UnitCost"
-            Param15_UnitCost.Value = cUnitCost
-            sCommand2.Parameters.Add("@UnitCost", cUnitCost)
+            Param15_UnitCost.Value = 0D
+            sCommand2.Parameters.Add("@UnitCost", 0D)
 
             sCommand2.Connection = mySQLConnection2
             DRE = sCommand2.ExecuteReader()
@@ -999,6 +1007,7 @@ Public Class frmPurchaseBin
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Timer1.Enabled = False
         Me.PurchaseBinTimeOut = True
         Me.Close()
     End Sub

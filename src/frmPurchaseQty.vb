@@ -1,8 +1,8 @@
 Public Class frmPurchaseQty
     Public NextLineNumber As Integer
     Public strSupplier As String
-    Public cUnitPrice As Integer
-    Public cUnitCost As Integer
+    Public cUnitPrice As Decimal
+    Public cUnitCost As Decimal
     Public ItemLeadTime As Integer
     ''' <summary>
     ''' These are Shared, so they carry over to every later instance, including the one opened after
@@ -149,10 +149,12 @@ Public Class frmPurchaseQty
             Dim MyCommand As SqlClient.SqlCommand
 
             MyConnection.Open()
-            ' Only the first row, the one with the lowest RecordID, is read for the capacity
-            ' check.
-            strSql = "SELECT * FROM vw_PO2 WHERE BinRestock='1' ORDER BY RecordID"
+            ' Only the first row of the entered bin, the one with the lowest RecordID, is read for
+            ' the capacity check.
+            strSql = "SELECT * FROM vw_PO2 WHERE BinRestock='1' AND BinStation=@Station AND BinMyNo=@MyNo ORDER BY RecordID"
             MyCommand = New SqlClient.SqlCommand(strSql, MyConnection)
+            MyCommand.Parameters.Add("@Station", Config.strDesignatedCrib)
+            MyCommand.Parameters.Add("@MyNo", txtBin.Text)
             MyDataReader = MyCommand.ExecuteReader(CommandBehavior.CloseConnection)
             If MyDataReader.Read Then
                 'IMPORTANT!
@@ -169,6 +171,8 @@ Public Class frmPurchaseQty
             Else
                 MsgBox("Invalid Bin.")
                 txtBin.Text = ""
+                MyDataReader.Close()
+                Exit Sub
             End If
 
             'At this point, the bin exists and should be ready for purchasing
@@ -190,6 +194,7 @@ Public Class frmPurchaseQty
                 End If
                 ' Stops before the confirmation so the user sees the reduced qty and must press
                 ' forward again to purchase it.
+                MyDataReader.Close()
                 Exit Sub
             End If
             'if the proposed qty is not too high, you may proceed
@@ -209,7 +214,7 @@ Public Class frmPurchaseQty
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString)
         End Try
     End Sub
 

@@ -61,6 +61,7 @@ Public Class frmVendor
     End Sub
 
     Private Sub imgBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgBack.Click
+        Timer1.Enabled = False
         Me.Close()
     End Sub
 
@@ -74,17 +75,20 @@ Public Class frmVendor
             GoTo NoItem
         End If
         SelectVendor = strSupplier
+        Timer1.Enabled = False
         Me.Close()
 NoItem:
     End Sub
 
     Private Sub lvwVendor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvwVendor.SelectedIndexChanged
-        ' Each selection change re-arms the idle timer.
+        ' Each selection change restarts the idle timer.
+        Timer1.Enabled = False
         Timer1.Interval = strTimeOut
         Timer1.Enabled = True
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Timer1.Enabled = False
         Me.Close()
     End Sub
 End Class

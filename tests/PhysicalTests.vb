@@ -55,6 +55,44 @@ Public Class PhysicalTests
     End Sub
 
     <Fact>
+    Public Sub MarkChangedOnALaterRowIsPosted()
+        Dim physical As frmPhysicalRFIDQty = Nothing
+        Count(Sub(f)
+                  physical = f
+                  f.txtScanRFID.Text = TagOnHand1
+                  Click(f.imgForward)
+              End Sub,
+              Sub(ui) ui.Then(Sub()
+                                  Assert.Equal(TagBurn, physical.dgrRFID.Cells(1, 0).Data)
+                                  Raise(physical.dgrRFID.Controls(0), "OnCellClick", New DataGridViewCellEventArgs(1, 1))
+                                  Click(physical.imgForward)
+                              End Sub))
+
+        Assert.True(physical.IsDisposed)
+        Assert.Equal({3, 0}, {Sql("SELECT OnHand FROM Bin WHERE MyNo = 'P1'"), Sql("SELECT BurnQty FROM Bin WHERE MyNo = 'P1'")})
+    End Sub
+
+    <Fact>
+    Public Sub MarksInTheContainerGridAreSaved()
+        Sql("UPDATE ItemRF SET Container = 1")
+        Dim physical As frmPhysicalRFIDQty = Nothing
+        Count(Sub(f)
+                  physical = f
+                  f.txtScanRFID.Text = TagOnHand1 & TagOnHand2
+                  Click(f.imgForward)
+              End Sub,
+              Sub(ui) ui.Then(Sub()
+                                  Assert.True(physical.dgrRFID2.Visible)
+                                  Raise(physical.dgrRFID2.Controls(0), "OnCellClick", New DataGridViewCellEventArgs(1, 0))
+                                  Click(physical.imgForward)
+                              End Sub))
+
+        Assert.True(physical.IsDisposed)
+        Assert.Equal("O", Sql("SELECT QtyType FROM ItemRF WHERE ItemRFID = @p0", TagBurn))
+        Assert.Equal({3, 0}, {Sql("SELECT OnHand FROM Bin WHERE MyNo = 'P1'"), Sql("SELECT BurnQty FROM Bin WHERE MyNo = 'P1'")})
+    End Sub
+
+    <Fact>
     Public Sub ForwardWithEmptyScanAsksForScan()
         Dim physical As frmPhysicalRFIDQty = Nothing
         Dim ui As Driver = Count(Sub(f)

@@ -712,54 +712,16 @@ Public Class frmPhysicalRFIDQty
             myCmd.CommandText = "sproc_DralanixPhysical"
             Dim myReader As SqlClient.SqlDataReader
 
-            Dim pStation As New SqlClient.SqlParameter
-            pStation.DbType = DbType.String
-            pStation.ParameterName = "@Station"
-            pStation.Value = strDesignatedCrib
             myCmd.Parameters.Add("@Station", strDesignatedCrib)
-
-            Dim pBin As New SqlClient.SqlParameter
-            pBin.DbType = DbType.String
-            pBin.ParameterName = "@Bin"
-            pBin.Value = lblBin2.Text
             myCmd.Parameters.Add("@Bin", lblBin2.Text)
-
-            Dim pEmp As New SqlClient.SqlParameter
-            pEmp.DbType = DbType.String
-            pEmp.ParameterName = "@Emp"
-            pEmp.Value = frmLogin.strLoginEmp
             myCmd.Parameters.Add("@Emp", frmLogin.strLoginEmp)
 
-            Dim pPhysicalOnHand As New SqlClient.SqlParameter
-            pPhysicalOnHand.DbType = DbType.Int32
-            pPhysicalOnHand.ParameterName = "@POnHand"
             ' The physical count is the tags scanned this session plus the unscanned tags marked
             ' in the grid. For example, 3 scanned on-hand tags plus 1 marked On Hand sends 4.
-            pPhysicalOnHand.Value = MyOnHand + TempOnHand
             myCmd.Parameters.Add("@POnHand", MyOnHand + TempOnHand)
-
-            Dim pPhysicalBurnQty As New SqlClient.SqlParameter
-            pPhysicalBurnQty.DbType = DbType.Int32
-            pPhysicalBurnQty.ParameterName = "@PBurnQty"
-            pPhysicalBurnQty.Value = MyBurn + TempBurn
             myCmd.Parameters.Add("@PBurnQty", MyBurn + TempBurn)
-
-            Dim pDate As New SqlClient.SqlParameter
-            pDate.DbType = DbType.DateTime
-            pDate.ParameterName = "@MyDate"
-            pDate.Value = DateTime.Today
             myCmd.Parameters.Add("@MyDate", DateTime.Today)
-
-            Dim pTime As New SqlClient.SqlParameter
-            pTime.DbType = DbType.DateTime
-            pTime.ParameterName = "@MyTime"
-            pTime.Value = DateTime.Now
             myCmd.Parameters.Add("@MyTime", DateTime.Now)
-
-            Dim pComment As New SqlClient.SqlParameter
-            pComment.DbType = DbType.String
-            pComment.ParameterName = "@Comment"
-            pComment.Value = ""
             myCmd.Parameters.Add("@Comment", "")
 
             myCmd.Connection = myConn

@@ -276,8 +276,6 @@ Public Class frmPurchaseBin
             Dim mySQLConnection As SqlConnection
 
             Dim DRE As SqlDataReader
-            Dim Param1, Param2, Param3, Param4, Param5, Param6, Param9, Param10 As SqlParameter
-            Dim Param11, Param13, Param14, Param15, Param15_UnitCost, Param16_UnitPrice As SqlParameter
 
             Config.DBConnect()
             mySQLConnection = New SqlConnection("Initial Catalog=" & Config.strDBName & _
@@ -289,96 +287,30 @@ Public Class frmPurchaseBin
             sCommand.CommandType = CommandType.StoredProcedure
             sCommand.CommandText = "sproc_Purchase"
 
-            Param2 = New SqlParameter
-            Param2.DbType = System.Data.DbType.String
-            Param2.ParameterName = "@Station"
-            Param2.Value = Config.strDesignatedCrib
             sCommand.Parameters.Add("@Station", Config.strDesignatedCrib)
-
-            Param1 = New SqlParameter
-            Param1.DbType = System.Data.DbType.String
-            Param1.ParameterName = "@Bin"
-            Param1.Value = txtBin.Text
             sCommand.Parameters.Add("@Bin", txtBin.Text)
-
-            Param10 = New SqlParameter
-            Param10.DbType = System.Data.DbType.String
-            Param10.ParameterName = "@Emp"
-            Param10.Value = frmLogin.strLoginEmp
             sCommand.Parameters.Add("@Emp", frmLogin.strLoginEmp)
-
-            Param3 = New SqlParameter
-            Param3.DbType = System.Data.DbType.DateTime
-            Param3.ParameterName = "@MyDate"
-            Param3.Value = Date.Today
             sCommand.Parameters.Add("@MyDate", Date.Today)
-
-            Param4 = New SqlParameter
-            Param4.DbType = System.Data.DbType.DateTime
-            Param4.ParameterName = "@MyTime"
-            Param4.Value = TimeOfDay.Now()
             sCommand.Parameters.Add("@MyTime", TimeOfDay.Now())
-
-            Param5 = New SqlParameter
-            Param5.DbType = System.Data.DbType.String
-            Param5.ParameterName = "@PoNo"
-            Param5.Value = txtPoNo.Text
             sCommand.Parameters.Add("@PoNo", txtPoNo.Text)
 
             ' The line number is re-read just before the call, so rows added since the screen was
             ' shown are taken into account.
             Call GetNextLine()
 
-            Param11 = New SqlParameter
-            Param11.DbType = System.Data.DbType.Int32
-            Param11.ParameterName = "@Line"
-            Param11.Value = Me.NextLineNumber ' set line to next line number
             sCommand.Parameters.Add("@Line", Me.NextLineNumber)
-
-            Param6 = New SqlParameter
-            Param6.DbType = System.Data.DbType.Int32
-            Param6.ParameterName = "@OrderQty"
-            Param6.Value = txtQty.Text
             sCommand.Parameters.Add("@OrderQty", txtQty.Text)
 
-            Param14 = New SqlParameter
-            Param14.DbType = System.Data.DbType.DateTime
-            Param14.ParameterName = "@DueDate"
             ' Due and promise dates are both today plus the lead time in days; a lead time of 7
             ' gives seven days from today.
-            Param14.Value = Date.Today.AddDays(Me.ItemLeadTime)
             sCommand.Parameters.Add("@DueDate", Date.Today.AddDays(Me.ItemLeadTime))
-
-            Param15 = New SqlParameter
-            Param15.DbType = System.Data.DbType.DateTime
-            Param15.ParameterName = "@PromiseDate"
-            Param15.Value = Date.Today.AddDays(Me.ItemLeadTime)
             sCommand.Parameters.Add("@PromiseDate", Date.Today.AddDays(Me.ItemLeadTime))
-
-            Param9 = New SqlParameter
-            Param9.DbType = System.Data.DbType.String
-            Param9.ParameterName = "@Supplier"
-            Param9.Value = strSupplier
             sCommand.Parameters.Add("@Supplier", strSupplier)
 
-            Param13 = New SqlParameter
-            Param13.DbType = System.Data.DbType.Int32
-            Param13.ParameterName = "@SpotTranCode"
             ' "0" marks a bin purchase. Spot buys pass their SpotBy code, and those codes start at
             ' 1.
-            Param13.Value = "0"
             sCommand.Parameters.Add("@SpotTranCode", "0")
-
-            Param16_UnitPrice = New SqlParameter
-            Param16_UnitPrice.DbType = System.Data.DbType.Currency
-            Param16_UnitPrice.ParameterName = "@UnitPrice"
-            Param16_UnitPrice.Value = cUnitPrice
             sCommand.Parameters.Add("@UnitPrice", cUnitPrice)
-
-            Param15_UnitCost = New SqlParameter
-            Param16_UnitPrice.DbType = System.Data.DbType.Currency
-            Param16_UnitPrice.ParameterName = "@UnitCost"
-            Param15_UnitCost.Value = cUnitCost
             sCommand.Parameters.Add("@UnitCost", cUnitCost)
 
             sCommand.Connection = mySQLConnection
@@ -844,8 +776,6 @@ Public Class frmPurchaseBin
             Dim mySQLConnection2 As SqlConnection
 
             Dim DRE As SqlDataReader
-            Dim Param1, Param2, Param3, Param4, Param5, Param6, Param9, Param10 As SqlParameter
-            Dim Param11, Param13, Param14, Param15, Param15_UnitCost, Param16_UnitPrice As SqlParameter
 
             Config.DBConnect()
             mySQLConnection2 = New SqlConnection("Initial Catalog=" & Config.strDBName & _
@@ -857,92 +787,25 @@ Public Class frmPurchaseBin
             sCommand2.CommandType = CommandType.StoredProcedure
             sCommand2.CommandText = "sproc_Purchase"
 
-            Param2 = New SqlParameter
-            Param2.DbType = System.Data.DbType.String
-            Param2.ParameterName = "@Station"
-            Param2.Value = "Spot"
             sCommand2.Parameters.Add("@Station", "Spot")
-
-            Param1 = New SqlParameter
-            Param1.DbType = System.Data.DbType.String
-            Param1.ParameterName = "@Bin"
-            Param1.Value = "SpotBuy"
             sCommand2.Parameters.Add("@Bin", "SpotBuy")
-
-            Param10 = New SqlParameter
-            Param10.DbType = System.Data.DbType.String
-            Param10.ParameterName = "@Emp"
-            Param10.Value = frmLogin.strLoginEmp
             sCommand2.Parameters.Add("@Emp", frmLogin.strLoginEmp)
-
-            Param3 = New SqlParameter
-            Param3.DbType = System.Data.DbType.DateTime
-            Param3.ParameterName = "@MyDate"
-            Param3.Value = Date.Today
             sCommand2.Parameters.Add("@MyDate", Date.Today)
-
-            Param4 = New SqlParameter
-            Param4.DbType = System.Data.DbType.DateTime
-            Param4.ParameterName = "@MyTime"
-            Param4.Value = TimeOfDay.Now()
             sCommand2.Parameters.Add("@MyTime", TimeOfDay.Now())
-
-            Param5 = New SqlParameter
-            Param5.DbType = System.Data.DbType.String
-            Param5.ParameterName = "@PoNo"
-            Param5.Value = txtPoNo2.Text
             sCommand2.Parameters.Add("@PoNo", txtPoNo2.Text)
 
             ' Spot lines continue the line sequence of the spot PO passed as @PoNo above.
             GetNextLine(txtPoNo2.Text)
 
-            Param11 = New SqlParameter
-            Param11.DbType = System.Data.DbType.Int32
-            Param11.ParameterName = "@Line"
-            Param11.Value = Me.NextLineNumber ' set line to next line number
             sCommand2.Parameters.Add("@Line", Me.NextLineNumber)
-
-            Param6 = New SqlParameter
-            Param6.DbType = System.Data.DbType.Int32
-            Param6.ParameterName = "@OrderQty"
-            Param6.Value = txtQty2.Text
             sCommand2.Parameters.Add("@OrderQty", txtQty2.Text)
-
-            Param14 = New SqlParameter
-            Param14.DbType = System.Data.DbType.DateTime
-            Param14.ParameterName = "@DueDate"
-            Param14.Value = Date.Today.AddDays(Me.ItemLeadTime)
             sCommand2.Parameters.Add("@DueDate", Date.Today.AddDays(Me.ItemLeadTime))
-
-            Param15 = New SqlParameter
-            Param15.DbType = System.Data.DbType.DateTime
-            Param15.ParameterName = "@PromiseDate"
-            Param15.Value = Date.Today.AddDays(Me.ItemLeadTime)
             sCommand2.Parameters.Add("@PromiseDate", Date.Today.AddDays(Me.ItemLeadTime))
-
-            Param9 = New SqlParameter
-            Param9.DbType = System.Data.DbType.String
-            Param9.ParameterName = "@Supplier"
-            Param9.Value = txtVend.Text
             sCommand2.Parameters.Add("@Supplier", txtVend.Text)
-
-            Param13 = New SqlParameter
-            Param13.DbType = System.Data.DbType.Int32
-            Param13.ParameterName = "@SpotTranCode"
-            Param13.Value = NextSpotTranCode
             sCommand2.Parameters.Add("@SpotTranCode", NextSpotTranCode)
 
-            Param16_UnitPrice = New SqlParameter
-            Param16_UnitPrice.DbType = System.Data.DbType.Currency
-            Param16_UnitPrice.ParameterName = "@UnitPrice"
             ' A spot item has no price or cost here; those of the Purchase tab's bin are not its own.
-            Param16_UnitPrice.Value = 0D
             sCommand2.Parameters.Add("@UnitPrice", 0D)
-
-            Param15_UnitCost = New SqlParameter
-            Param15_UnitCost.DbType = System.Data.DbType.Currency
-            Param15_UnitCost.ParameterName = "@UnitCost"
-            Param15_UnitCost.Value = 0D
             sCommand2.Parameters.Add("@UnitCost", 0D)
 
             sCommand2.Connection = mySQLConnection2

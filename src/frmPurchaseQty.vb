@@ -247,111 +247,30 @@ Public Class frmPurchaseQty
             MyConnection.Open()
 
             Dim MyCommand As New SqlClient.SqlCommand
-            Dim rsPrimaryKey As SqlClient.SqlParameter
-            Dim rsDateKey As SqlClient.SqlParameter
-            Dim rsTimeKey As SqlClient.SqlParameter
-            Dim rsEmpKey As SqlClient.SqlParameter
-            Dim rsBinKey As SqlClient.SqlParameter
-            Dim rsStationKey As SqlClient.SqlParameter
-            Dim rsLineKey As SqlClient.SqlParameter
-            Dim rsQtyKey As SqlClient.SqlParameter
-            Dim rsDueDateKey As SqlClient.SqlParameter
-            Dim rsPromiseDateKey As SqlClient.SqlParameter
-            Dim rsSpotPurchaseKey As SqlClient.SqlParameter
-            Dim rsUnitCostKey As SqlClient.SqlParameter
-            Dim rsUnitPriceKey As SqlClient.SqlParameter
-            Dim rsSupplierKey As SqlClient.SqlParameter
 
             MyCommand.CommandType = CommandType.StoredProcedure
             MyCommand.CommandText = "sproc_Purchase"
 
-            rsStationKey = New SqlClient.SqlParameter
-            rsStationKey.DbType = DbType.String
-            rsStationKey.ParameterName = "@Station"
-            rsStationKey.Value = Config.strDesignatedCrib
             MyCommand.Parameters.Add("@Station", Config.strDesignatedCrib)
-
-            rsBinKey = New SqlClient.SqlParameter
-            rsBinKey.DbType = DbType.String
-            rsBinKey.ParameterName = "@Bin"
-            rsBinKey.Value = txtBin.Text
             MyCommand.Parameters.Add("@Bin", txtBin.Text)
-
-            rsEmpKey = New SqlClient.SqlParameter
-            rsEmpKey.DbType = DbType.String
-            rsEmpKey.ParameterName = "@Emp"
-            rsEmpKey.Value = frmLogin.strLoginEmp
             MyCommand.Parameters.Add("@Emp", frmLogin.strLoginEmp)
-
-            rsDateKey = New SqlClient.SqlParameter
-            rsDateKey.DbType = DbType.DateTime
-            rsDateKey.ParameterName = "@MyDate"
-            rsDateKey.Value = Date.Today
             MyCommand.Parameters.Add("@MyDate", Date.Today)
-
-            rsTimeKey = New SqlClient.SqlParameter
-            rsTimeKey.DbType = DbType.DateTime
-            rsTimeKey.ParameterName = "@MyTime"
-            rsTimeKey.Value = Date.Now
             MyCommand.Parameters.Add("@MyTime", Date.Now)
-
-            rsPrimaryKey = New SqlClient.SqlParameter
-            rsPrimaryKey.DbType = DbType.String
-            rsPrimaryKey.ParameterName = "@PoNo"
-            rsPrimaryKey.Value = txtPoNo.Text
             MyCommand.Parameters.Add("@PoNo", txtPoNo.Text)
 
             ' Must run before @Line is added. It uses the PO# currently in txtPoNo to find that
             ' PO's highest line.
             GetNextLine()
-            rsLineKey = New SqlClient.SqlParameter
-            rsLineKey.DbType = DbType.Int32
-            rsLineKey.ParameterName = "@Line"
-            rsLineKey.Value = NextLineNumber
             MyCommand.Parameters.Add("@Line", NextLineNumber)
-
-            rsQtyKey = New SqlClient.SqlParameter
-            rsQtyKey.DbType = DbType.Int32
-            rsQtyKey.ParameterName = "@OrderQty"
-            rsQtyKey.Value = txtQty.Text
             MyCommand.Parameters.Add("@OrderQty", txtQty.Text)
 
-            rsDueDateKey = New SqlClient.SqlParameter
-            rsDueDateKey.DbType = DbType.DateTime
-            rsDueDateKey.ParameterName = "@DueDate"
             ' Due date is today plus the lead time read from the bin row, e.g. lead time 14 gives
             ' two weeks from today. Promise date below uses the same value.
-            rsDueDateKey.Value = Date.Today.AddDays(ItemLeadTime)
             MyCommand.Parameters.Add("@DueDate", Date.Today.AddDays(ItemLeadTime))
-
-            rsPromiseDateKey = New SqlClient.SqlParameter
-            rsPromiseDateKey.DbType = DbType.DateTime
-            rsPromiseDateKey.ParameterName = "@PromiseDate"
-            rsPromiseDateKey.Value = Date.Today.AddDays(ItemLeadTime)
             MyCommand.Parameters.Add("@PromiseDate", Date.Today.AddDays(ItemLeadTime))
-
-            rsSupplierKey = New SqlClient.SqlParameter
-            rsSupplierKey.DbType = DbType.String
-            rsSupplierKey.ParameterName = "@Supplier"
-            rsSupplierKey.Value = strSupplier
             MyCommand.Parameters.Add("@Supplier", strSupplier)
-
-            rsSpotPurchaseKey = New SqlClient.SqlParameter
-            rsSpotPurchaseKey.DbType = DbType.Int32
-            rsSpotPurchaseKey.ParameterName = "@SpotTranCode"
-            rsSpotPurchaseKey.Value = "0"
             MyCommand.Parameters.Add("@SpotTranCode", "0")
-
-            rsUnitPriceKey = New SqlClient.SqlParameter
-            rsUnitPriceKey.DbType = DbType.Currency
-            rsUnitPriceKey.ParameterName = "@UnitPrice"
-            rsUnitPriceKey.Value = cUnitPrice
             MyCommand.Parameters.Add("@UnitPrice", cUnitPrice)
-
-            rsUnitCostKey = New SqlClient.SqlParameter
-            rsUnitCostKey.DbType = DbType.Currency
-            rsUnitCostKey.ParameterName = "@UnitCost"
-            rsUnitCostKey.Value = cUnitCost
             MyCommand.Parameters.Add("@UnitCost", cUnitCost)
 
             MyCommand.Connection = MyConnection

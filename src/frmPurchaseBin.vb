@@ -291,7 +291,7 @@ Public Class frmPurchaseBin
             sCommand.Parameters.Add("@Bin", txtBin.Text)
             sCommand.Parameters.Add("@Emp", frmLogin.strLoginEmp)
             sCommand.Parameters.Add("@MyDate", Date.Today)
-            sCommand.Parameters.Add("@MyTime", TimeOfDay.Now())
+            sCommand.Parameters.Add("@MyTime", Date.Now)
             sCommand.Parameters.Add("@PoNo", txtPoNo.Text)
 
             ' The line number is re-read just before the call, so rows added since the screen was
@@ -791,7 +791,7 @@ Public Class frmPurchaseBin
             sCommand2.Parameters.Add("@Bin", "SpotBuy")
             sCommand2.Parameters.Add("@Emp", frmLogin.strLoginEmp)
             sCommand2.Parameters.Add("@MyDate", Date.Today)
-            sCommand2.Parameters.Add("@MyTime", TimeOfDay.Now())
+            sCommand2.Parameters.Add("@MyTime", Date.Now)
             sCommand2.Parameters.Add("@PoNo", txtPoNo2.Text)
 
             ' Spot lines continue the line sequence of the spot PO passed as @PoNo above.

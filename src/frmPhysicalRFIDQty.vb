@@ -247,7 +247,7 @@ Public Class frmPhysicalRFIDQty
                 mySecondConn.Open()
 
                 Dim cmd As New System.Data.SqlClient.SqlCommand("DELETE FROM TempItemRF", mySecondConn)
-                Dim A As Integer = cmd.ExecuteNonQuery()
+                cmd.ExecuteNonQuery()
 
                 Dim strSQL2 As String
 
@@ -263,7 +263,7 @@ Public Class frmPhysicalRFIDQty
                 cmd.Parameters.Add("@QtyType", MyReader.Item("QtyType").ToString)
                 cmd.Parameters.Add("@Container", Container)
 
-                A = cmd.ExecuteNonQuery()
+                cmd.ExecuteNonQuery()
 
                 Do While MyReader.Read
 
@@ -279,7 +279,7 @@ Public Class frmPhysicalRFIDQty
                     cmd.Parameters.Add("@QtyType", MyReader.Item("QtyType").ToString)
                     cmd.Parameters.Add("@Container", Container)
 
-                    A = cmd.ExecuteNonQuery()
+                    cmd.ExecuteNonQuery()
 
                 Loop
 
@@ -309,19 +309,14 @@ Public Class frmPhysicalRFIDQty
         Dim NumberOfSegments As Double
         Dim segmentLength As Integer
         Dim MyString As String = txtScanRFID.Text
-        Dim A As Integer
         Dim x As Integer
-        Dim SegmentCounter As Integer
         Dim LargeSegment As String
         Dim SmallSegment As String
-        Dim MyReader As SqlDataReader
-        Dim MyCmd As SqlCommand
-        Dim MyConnection As SqlConnection
         Dim cmd As SqlCommand
 
         StringLength = Len(MyString)
 
-        NumberOfSegments = CInt(StringLength.ToString) / 24
+        NumberOfSegments = StringLength / 24
 
         segmentLength = 24
         DBConnect()
@@ -353,7 +348,7 @@ Public Class frmPhysicalRFIDQty
                 ' counted twice.
                 cmd = New System.Data.SqlClient.SqlCommand("DELETE FROM TempItemRF WHERE ItemRFID=@ItemRFID", myConn)
                 cmd.Parameters.Add("@ItemRFID", SmallSegment)
-                A = cmd.ExecuteNonQuery
+                cmd.ExecuteNonQuery
                 ' This total is never reset between scans after load, so it keeps growing across
                 ' repeated Forward or Enter submissions.
                 ItemRFIDFound = ItemRFIDFound + 1
@@ -373,7 +368,6 @@ Public Class frmPhysicalRFIDQty
             segmentLength = segmentLength + 24
 
         Next
-        A = 0
         cmd = Nothing
         myConn.Close()
         myConn = Nothing
@@ -394,8 +388,6 @@ Public Class frmPhysicalRFIDQty
         Dim MyConnection As SqlConnection
         Dim strSQL As String
         Dim MyReader As SqlDataReader
-        Dim Taken As Integer
-        Dim Container As Integer
         Dim myRow As Resco.Controls.SmartGrid.Row
 
         Try
@@ -557,7 +549,6 @@ Public Class frmPhysicalRFIDQty
         Dim dgrRFID As Resco.Controls.SmartGrid.SmartGrid = If(dgrRFID2.Visible, dgrRFID2, Me.dgrRFID)
         Dim cnt As Integer
         Dim updateCmd As SqlCommand
-        Dim A As Integer
         TempOnHand = 0
         TempBurn = 0
         DBConnect()
@@ -608,14 +599,14 @@ Public Class frmPhysicalRFIDQty
                 strSQL = "UPDATE ItemRF SET QtyType='O' WHERE ItemRFID=@ItemRFID"
                 updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
                 updateCmd.Parameters.Add("@ItemRFID", dgrRFID.Cells(cnt, 0).Data.ToString)
-                A = updateCmd.ExecuteNonQuery()
+                updateCmd.ExecuteNonQuery()
 
                 If Len(dgrRFID.Cells(cnt, 3).Data) > 0 Then
                     strSQL = "UPDATE Serial SET QtyType='O' WHERE Item=@Item AND Serial=@Serial"
                     updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
                     updateCmd.Parameters.Add("@Item", lblItem2.Text)
                     updateCmd.Parameters.Add("@Serial", dgrRFID.Cells(cnt, 3).Data.ToString)
-                    A = updateCmd.ExecuteNonQuery()
+                    updateCmd.ExecuteNonQuery()
 
                 End If
 
@@ -626,14 +617,14 @@ Public Class frmPhysicalRFIDQty
                 strSQL = "UPDATE ItemRF SET QtyType='B' WHERE ItemRFID=@ItemRFID"
                 updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
                 updateCmd.Parameters.Add("@ItemRFID", dgrRFID.Cells(cnt, 0).Data.ToString)
-                A = updateCmd.ExecuteNonQuery()
+                updateCmd.ExecuteNonQuery()
 
                 If Len(dgrRFID.Cells(cnt, 3).Data) > 0 Then
                     strSQL = "UPDATE Serial SET QtyType='B' WHERE Item=@Item AND Serial=@Serial"
                     updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
                     updateCmd.Parameters.Add("@Item", lblItem2.Text)
                     updateCmd.Parameters.Add("@Serial", dgrRFID.Cells(cnt, 3).Data.ToString)
-                    A = updateCmd.ExecuteNonQuery()
+                    updateCmd.ExecuteNonQuery()
 
                 End If
 
@@ -644,14 +635,14 @@ Public Class frmPhysicalRFIDQty
                 strSQL = "UPDATE ItemRF SET QtyType='' WHERE ItemRFID=@ItemRFID"
                 updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
                 updateCmd.Parameters.Add("@ItemRFID", dgrRFID.Cells(cnt, 0).Data.ToString)
-                A = updateCmd.ExecuteNonQuery()
+                updateCmd.ExecuteNonQuery()
 
                 If Len(dgrRFID.Cells(cnt, 3).Data) > 0 Then
                     strSQL = "UPDATE Serial SET QtyType='' WHERE Item=@Item AND Serial=@Serial"
                     updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
                     updateCmd.Parameters.Add("@Item", lblItem2.Text)
                     updateCmd.Parameters.Add("@Serial", dgrRFID.Cells(cnt, 3).Data.ToString)
-                    A = updateCmd.ExecuteNonQuery()
+                    updateCmd.ExecuteNonQuery()
 
                 End If
 
@@ -659,7 +650,6 @@ Public Class frmPhysicalRFIDQty
 
         Next
 
-        A = 0
         updateCmd = Nothing
 
         scanRFIDcomplete = True
@@ -672,7 +662,6 @@ Public Class frmPhysicalRFIDQty
         Else
             Try
 
-                A = 0
                 Dim strSQL As String
                 strSQL = "UPDATE Bin SET LastCount=@LastCount WHERE Station=@Station AND MyNo=@MyNo"
                 updateCmd = New System.Data.SqlClient.SqlCommand(strSQL, myConn)
@@ -680,9 +669,8 @@ Public Class frmPhysicalRFIDQty
                 updateCmd.Parameters.Add("@LastCount", CStr(Today.Date))
                 updateCmd.Parameters.Add("@Station", strDesignatedCrib)
                 updateCmd.Parameters.Add("@MyNo", lblBin2.Text)
-                A = updateCmd.ExecuteNonQuery()
+                updateCmd.ExecuteNonQuery()
                 updateCmd = Nothing
-                A = 0
 
             Catch ex As Exception
                 MsgBox(ex.ToString)
@@ -732,18 +720,16 @@ Public Class frmPhysicalRFIDQty
             Loop
 
             myReader.Close()
-            myReader.Close()
             myConn.Close()
 
             myReader = Nothing
             myConn = Nothing
 
-            Dim A As Integer
             DBConnect()
             Dim mySecondConn As New SqlConnection("Initial Catalog=" & strDBName & ";Data Source=" & strDBServer & ";User ID=" & strDBLogin & ";password=" & strDBPassword & ";connect Timeout=20")
             mySecondConn.Open()
             Dim cmd As New System.Data.SqlClient.SqlCommand("DELETE FROM TempItemRF", mySecondConn)
-            A = cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             mySecondConn.Close()
             mySecondConn = Nothing
 

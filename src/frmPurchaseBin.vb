@@ -15,10 +15,7 @@ Public Class frmPurchaseBin
 
     Public Function ValidLetterNumbers(ByVal input As String) As Boolean
         Dim pattern As String = "[^A-Za-z0-9]"
-
-        Dim result As Boolean = Not Regex.IsMatch(input, pattern)
-
-        Return result
+        Return Not Regex.IsMatch(input, pattern)
     End Function
 
     ''' <summary>
@@ -27,10 +24,7 @@ Public Class frmPurchaseBin
     ''' </summary>
     Public Function ValidNumbers(ByVal input As String) As Boolean
         Dim pattern As String = "[0-9]"
-
-        Dim result As Boolean = Not Regex.IsMatch(input, pattern)
-
-        Return result
+        Return Not Regex.IsMatch(input, pattern)
     End Function
 
     ''' <summary>
@@ -768,8 +762,7 @@ Public Class frmPurchaseBin
             spotByCommand.Parameters.Add("@Qty", txtQty2.Text)
             spotByCommand.Parameters.Add("@Vendor", txtVend.Text)
 
-            Dim intRows As Integer
-            intRows = spotByCommand.ExecuteNonQuery()
+            spotByCommand.ExecuteNonQuery()
             spotBySQLConnection.Close()
 
             Dim sCommand2 As SqlCommand

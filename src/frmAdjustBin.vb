@@ -99,7 +99,7 @@ Public Class frmAdjustBin
         Me.txtBin.BackColor = Color.Green
 
         ' Both Enter and Tab submit.
-        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Then
+        If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab) Then
             If Len(Me.txtBin.Text) > 0 Then
                 ' The timer is stopped before the database work and any child dialog so it cannot
                 ' close this form underneath them.
@@ -118,7 +118,7 @@ Public Class frmAdjustBin
 
         Me.txtFind.BackColor = Color.Green
 
-        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Then
+        If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab) Then
             ' Grab search string and pass it into frmAdjustBinSearch form
             If Len(Me.txtFind.Text) > 0 Then
                 Me.Timer1.Enabled = False

@@ -50,7 +50,7 @@ Public Class frmAdjustPrompt
 
     Private Sub txtQty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtQty.KeyPress
         Me.txtQty.BackColor = Color.Green
-        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Then
+        If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab) Then
             processAdjustPrompt()
         End If
     End Sub

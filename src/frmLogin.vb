@@ -25,7 +25,7 @@ Public Class frmLogin
 
     Private Sub txtEmp_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtEmp.KeyPress
         Me.txtEmp.BackColor = Color.Green
-        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Then
+        If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab) Then
             processLogin()
         End If
     End Sub

@@ -36,7 +36,7 @@ Public Class frmOptions
     End Sub
 
     Private Sub txtCrib_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCrib.KeyPress
-        If (e.KeyChar = Chr(13)) Or (e.KeyChar = Chr(9)) Then
+        If (e.KeyChar = ChrW(Keys.Enter)) Or (e.KeyChar = ChrW(Keys.Tab)) Then
             ' Stopped so the modal save message cannot trip the timeout, then restarted for a full
             ' period afterwards.
             Timer1.Enabled = False

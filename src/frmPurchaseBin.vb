@@ -382,19 +382,19 @@ Public Class frmPurchaseBin
     End Sub
 
     Private Sub txtPoNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPoNo.KeyPress
-        If (e.KeyChar = ChrW(13) Or e.KeyChar = ChrW(9)) Then
+        If (e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab)) Then
             txtBin.Focus()
         End If
     End Sub
 
     Private Sub txtBin_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBin.KeyPress
-        If (e.KeyChar = ChrW(13) Or e.KeyChar = ChrW(9)) Then
+        If (e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab)) Then
             txtQty.Focus()
         End If
     End Sub
 
     Private Sub txtQty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtQty.KeyPress
-        If (e.KeyChar = ChrW(13) Or e.KeyChar = ChrW(9)) Then
+        If (e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab)) Then
             ' Enter or Tab submits only when the text is non-empty and contains a digit.
             If Len(Me.txtQty.Text) > 0 And Not Me.ValidNumbers(Me.txtQty.Text) Then
                 processPurchaseBin()
@@ -632,7 +632,7 @@ Public Class frmPurchaseBin
     ''' </summary>
     Private Sub txtItem_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtItem.KeyPress
         Me.txtItem.BackColor = Color.Green
-        If (e.KeyChar = ChrW(13) Or e.KeyChar = ChrW(9)) Then
+        If (e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab)) Then
             txtQty2.Focus()
         End If
     End Sub
@@ -642,7 +642,7 @@ Public Class frmPurchaseBin
     ''' </summary>
     Private Sub txtQty2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtQty2.KeyPress
         Me.txtQty2.BackColor = Color.Green
-        If (e.KeyChar = ChrW(13) Or e.KeyChar = ChrW(9)) Then
+        If (e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab)) Then
             processSpotBuy()
         End If
     End Sub

@@ -205,9 +205,8 @@ Public Class frmPurchaseQty
             MyConnection = Nothing
 
             wMsg = MsgBox("Purchase Now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Confirm")
-            ' 6 is the Yes result of a YesNo message box. Any other answer leaves the entry
-            ' untouched.
-            If wMsg = 6 Then
+            ' Any answer other than Yes leaves the entry untouched.
+            If wMsg = vbYes Then
                 CallStoredProcWithArgs()
             Else
                 Exit Sub
@@ -343,12 +342,12 @@ Public Class frmPurchaseQty
     End Sub
 
     Private Sub txtPoNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPoNo.KeyPress
-        ' Enter (13) or Tab (9) moves on to the bin field.
-        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Then txtBin.Focus()
+        ' Enter or Tab moves on to the bin field.
+        If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab) Then txtBin.Focus()
     End Sub
 
     Private Sub txtBin_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBin.KeyPress
-        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Then
+        If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ChrW(Keys.Tab) Then
         End If
     End Sub
 End Class

@@ -211,10 +211,10 @@ Public Class frmAdjustBin
             conn.Open()
 
             ' * Instantiate a new command with a query and connection
-            Dim strBinFoSQL As String
-            strBinFoSQL = "SELECT Bin.Station, Bin.MyNo, Bin.Item, Bin.OnHand, Bin.BurnQty, Item.Description1, Item.Description2, Item.ItemType FROM Bin "
-            strBinFoSQL = strBinFoSQL & "INNER JOIN Item ON Bin.Item = Item.Code WHERE Station=@Station AND Bin.MyNo=@MyNo"
-            Dim cmd As New System.Data.SqlClient.SqlCommand(strBinFoSQL, conn)
+            Dim strBinInfoSQL As String
+            strBinInfoSQL = "SELECT Bin.Station, Bin.MyNo, Bin.Item, Bin.OnHand, Bin.BurnQty, Item.Description1, Item.Description2, Item.ItemType FROM Bin "
+            strBinInfoSQL = strBinInfoSQL & "INNER JOIN Item ON Bin.Item = Item.Code WHERE Station=@Station AND Bin.MyNo=@MyNo"
+            Dim cmd As New System.Data.SqlClient.SqlCommand(strBinInfoSQL, conn)
             ' If() turns a Nothing crib into an empty string, so the parameter always carries a
             ' value.
             cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@Station", If(Config.strDesignatedCrib, "")))
@@ -269,10 +269,10 @@ Public Class frmAdjustBin
             conn.Open()
 
             ' * Instantiate a new command with a query and connection
-            Dim strBinFoSQL As String
+            Dim strBinInfoSQL As String
             ' This is only an existence check. The details come from GetBinInfo.
-            strBinFoSQL = "SELECT Station, MyNo FROM Bin WHERE Station=@Station AND MyNo=@MyNo"
-            Dim cmd As New System.Data.SqlClient.SqlCommand(strBinFoSQL, conn)
+            strBinInfoSQL = "SELECT Station, MyNo FROM Bin WHERE Station=@Station AND MyNo=@MyNo"
+            Dim cmd As New System.Data.SqlClient.SqlCommand(strBinInfoSQL, conn)
             cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@Station", If(Config.strDesignatedCrib, "")))
             cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@MyNo", Me.txtBin.Text))
 

@@ -49,18 +49,18 @@ Public Class frmOptions
     Private Sub processOptions()
 
         Dim strAppPath As String = Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
-        Dim strURLCrib As String
-        Dim strCompanyCode As String
+        Dim strServer As String
+        Dim strDatabase As String
         Dim strCrib As String
-        Dim strEnableBeeperCrib As String
-        Dim strEnableBeeperFastLane As String
-        Dim strAutoShutdownScan As String
+        Dim strLogin As String
+        Dim strPassword As String
+        Dim strDeviceMode As String
         ' With no config file, nothing is saved and no message appears.
         If File.Exists(strAppPath & "\config.txt") Then
             Dim objReader As StreamReader = File.OpenText(strAppPath & "\config.txt")
             Dim strRowText As String
-            Dim strPreviousLine As String = ""
-            Dim strTotalPreviousLine As String
+            Dim strBeforeCrib As String = ""
+            Dim strAfterCrib As String
 
             ' Every line is read, but only the last line's fields survive, and the rewrite below
             ' leaves the file with that single line.
@@ -70,21 +70,21 @@ Public Class frmOptions
                 ' example, "a|b|c|d|OLD|e|f" is written back as "a|b|c|d|NEW|e|f".
                 Dim strArray As String() = strRowText.Split("|"c)
                 Dim strTimeOut As String
-                strURLCrib = strArray(0)
-                strCompanyCode = strArray(1)
-                strEnableBeeperCrib = strArray(2)
-                strEnableBeeperFastLane = strArray(3)
+                strServer = strArray(0)
+                strDatabase = strArray(1)
+                strLogin = strArray(2)
+                strPassword = strArray(3)
                 strCrib = strArray(4)
-                strAutoShutdownScan = strArray(5)
+                strDeviceMode = strArray(5)
                 strTimeOut = strArray(6)
-                strPreviousLine = strURLCrib & "|" & strCompanyCode & "|" & strEnableBeeperCrib & "|" & strEnableBeeperFastLane
-                strTotalPreviousLine = strAutoShutdownScan & "|" & strTimeOut
+                strBeforeCrib = strServer & "|" & strDatabase & "|" & strLogin & "|" & strPassword
+                strAfterCrib = strDeviceMode & "|" & strTimeOut
             Loop
             objReader.Close()
             ' The reader is closed first because CreateText truncates the same file.
             Dim objFile As StreamWriter = File.CreateText(strAppPath & "\config.txt")
             With objFile
-                .WriteLine(strPreviousLine & "|" & txtCrib.Text & "|" & strTotalPreviousLine)
+                .WriteLine(strBeforeCrib & "|" & txtCrib.Text & "|" & strAfterCrib)
             End With
             objFile.Close()
             MsgBox("Save Completed.", MsgBoxStyle.OkOnly)

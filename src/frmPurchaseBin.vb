@@ -496,19 +496,19 @@ Public Class frmPurchaseBin
             End If
             ' The request plus what is already committed must fit the bin count. With BinMyCount
             ' 100, on order 20, on hand 30, burn 5 and issued 10, 65 is committed. A request of 50
-            ' gives p2 = 115 and a suggestion of PX2 = 50 - 15 = 35, and 35 then passes because
-            ' 100 is not below 100. If 65 or more is committed, PX2 is negative and the box is set
-            ' to 0.
-            Dim p1, p2, PX2 As Integer
-            p1 = CType(Me.txtQty.Text, Integer)
-            p2 = p1 + (BinOO + BinOH + BinIss)
-            If BinCap < p2 Then
-                PX2 = p1 - (p2 - BinCap)
+            ' gives TotalWithQty = 115 and a suggestion of NewQty = 50 - 15 = 35, and 35 then passes
+            ' because 100 is not below 100. If 65 or more is committed, NewQty is negative and the box
+            ' is set to 0.
+            Dim intQty, TotalWithQty, NewQty As Integer
+            intQty = CType(Me.txtQty.Text, Integer)
+            TotalWithQty = intQty + (BinOO + BinOH + BinIss)
+            If BinCap < TotalWithQty Then
+                NewQty = intQty - (TotalWithQty - BinCap)
                 MsgBox("Purchase Qty Exceeds Bin Capacity!")
-                If PX2 < 0 Then
+                If NewQty < 0 Then
                     Me.txtQty.Text = "0"
                 Else
-                    Me.txtQty.Text = PX2.ToString
+                    Me.txtQty.Text = NewQty.ToString
                 End If
                 ' The purchase is not made. The reduced quantity has to be submitted again.
                 Reader.Close()
@@ -516,9 +516,9 @@ Public Class frmPurchaseBin
 
             Else
                 If Len(Me.txtBin.Text) <> 0 Then
-                    Dim strMsg2 As Integer
-                    strMsg2 = MsgBox("Purchase Now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Confirm")
-                    If strMsg2 = vbYes Then
+                    Dim wMsg As Integer
+                    wMsg = MsgBox("Purchase Now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Confirm")
+                    If wMsg = vbYes Then
                         Reader.Close()
                         CallStoredProcWithArgs()
                         Exit Sub
@@ -697,9 +697,9 @@ Public Class frmPurchaseBin
         If Len(txtQty2.Text) = 0 Then
             Exit Sub
         Else
-            Dim strMsg2 As Integer
-            strMsg2 = MsgBox("Purchase Now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Confirm")
-            If strMsg2 = vbYes Then
+            Dim wMsg As Integer
+            wMsg = MsgBox("Purchase Now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Confirm")
+            If wMsg = vbYes Then
                 CallStoredProcWithArgs2()
             End If
         End If

@@ -483,8 +483,7 @@ Public Class frmPurchaseBin
                 BinOH = CType(Reader("BinOnHand"), Integer) + CType(Reader("BinBurnQty"), Integer)
                 BinCap = CType(Reader("BinMyCount"), Integer)
                 BinIss = CType(Reader("BinIssueQty"), Integer)
-                If IsDBNull(Reader("ItemLeadTime")) Then
-                Else
+                If Not IsDBNull(Reader("ItemLeadTime")) Then
                     Me.ItemLeadTime = CType(Reader("ItemLeadTime"), Integer)
                 End If
             Else

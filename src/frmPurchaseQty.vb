@@ -184,7 +184,7 @@ Public Class frmPurchaseQty
             ' BinMyCount is 30, NewQty is 10 - (38 - 30) = 2. If the total already exceeds the
             ' count without the new qty, the result is negative and the field shows 0.
             TotalWithQty = intQty + (OnOrder + OnHand + IssueQty)
-            If CInt(MyCount) < TotalWithQty Then   'if proposed qty is going to exceed bin capacity... 
+            If MyCount < TotalWithQty Then   'if proposed qty is going to exceed bin capacity... 
                 NewQty = intQty - (TotalWithQty - MyCount)      'reset the qty so you don't exceed bin capacity
                 MsgBox("Purchase Qty Exceeds Bin Capacity!")
                 If NewQty < 0 Then
